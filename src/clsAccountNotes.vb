@@ -1,0 +1,67 @@
+Option Strict Off
+Option Explicit On
+
+Imports RAMV.GlobalSettings
+Imports System.Threading
+Imports RPSFont
+Imports System.Runtime.InteropServices
+
+<ProgId("clsAccountNotes_NET.clsAccountNotes")> _
+Public Class clsAccountNotes
+
+#Region "Members"
+    Private m_oForm As frmAccountNotes
+    Public Shared bAccountNotesAlreadyOpen As Boolean = False
+#End Region
+
+#Region "Public Methods"
+    ''' <summary>
+    ''' Only one dialog may be open at a time. The shared flag is set here and cleared only in the
+    ''' form's FormClosed handler, so a second call while the dialog is open does nothing.
+    ''' </summary>
+    Public Sub Initialize(ByRef nValues As Object)
+        If Not bAccountNotesAlreadyOpen Then
+            Dim t As New Thread(AddressOf ShowAccountNotes)
+            t.Start(nValues)
+            bAccountNotesAlreadyOpen = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This runs on the new thread. nValues must be the panel GUID string, and Display blocks this
+    ''' thread until the form closes.
+    ''' </summary>
+    Public Sub ShowAccountNotes(ByVal nValues As Object)
+        Main()
+        m_sPanelGUID = CType(nValues, String)
+        m_oForm = New frmAccountNotes
+        m_oForm.Display(m_sPanelGUID)
+    End Sub
+
+    Public Sub Terminate()
+        If m_oForm Is Nothing = False Then
+            If Not m_oForm.bIsDirty Then
+                m_oForm.Close()
+                m_oForm.Dispose()
+                Exit Sub
+            End If
+
+
+            'prompt user
+            Dim iRet As MsgBoxResult
+            iRet = MsgBox(GetMultiString(1916) & vbNewLine & GetMultiString(554), CType(MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal, MsgBoxStyle), GetMultiString(555))
+            If iRet = MsgBoxResult.Yes Then
+                m_oForm.Save()
+            Else
+                ' Clearing the flag on No stops FormClosed from asking the same question a second
+                ' time.
+                m_oForm.bIsDirty = False
+            End If
+            m_oForm.Close()
+            m_oForm.Dispose()
+        End If
+    End Sub
+#End Region
+
+
+End Class
