@@ -18,6 +18,7 @@ Module modDbObj
     Private DB_USER_PWD As String
     Private mDListLocal As String ': The name of the local database from Glsetup.isc
     Private mDListNet As String ': The name of the network database from Glsetup.isc
+    Public gDbObj As dbObj.clsDListClass ' The initialization class used to set all globals: gDB, gDBA, gDBU, gdbp.
 
     Public DB_STRING As String
 
@@ -55,6 +56,41 @@ Module modDbObj
     ': *** CONSTANTS RELATED TO SQL DEADLOCKS ************************************
     Public Const RETRY_CANCEL As Short = 2
     '/*****************************************************************************/
+
+    ''' <summary>
+    ''' Main calls this before any notes are read: the local database is Local.mdb in folder 3 of
+    ''' the global settings.
+    ''' </summary>
+    Public Sub InitDbObj()
+        gDbObj = New dbObj.clsDListClass
+        mDListLocal = System.IO.Path.Combine(RAMV.GlobalSettings.CGlobalSettings.GetFolderValue(3), "Local.mdb")
+    End Sub
+
+    ''' <summary>
+    ''' Opens the local database with the password DB_STRING_1. Returns 0 or the error number; an
+    ''' error is logged without a message box, and the caller's handler shows it.
+    ''' </summary>
+    Public Function OpenSecureDB(ByVal Table As String, ByRef db As DAO.Database, ByVal bReadOnly As Boolean) As Integer
+        On Error GoTo EH
+
+        db = DAODBEngine_definst.OpenDatabase(mDListLocal, False, bReadOnly, ";PWD=" & DB_STRING_1)
+        OpenSecureDB = SUCCESS
+
+    ExitHere:
+        On Error Resume Next
+        Exit Function
+
+    EH:
+        OpenSecureDB = Err.Number
+        With gErrObj
+            .Add(Err.Number, , , , Today, TimeOfDay, , mcMODULE_NAME, "OpenSecureDB()", , , , , gWarningLevel)
+            .AddlText = mDListLocal
+            .LogError()
+            .Clear()
+        End With
+        Resume ExitHere
+
+    End Function
 
     Private Function ReplaceVariable( _
         ByVal Text As String, _
