@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 ' Stand-in for the ErrorObject COM server, which can't be had here: it keeps the error that Add
-' was given, shows it in a message box and appends it as a line to ErrorObject.log beside this
-' assembly. CreateObject("ErrorObject.clsErrorObject") finds it by its ProgId.
+' was given, shows it in a message box and appends it as a line to ErrorObject.log beside the
+' program. CreateObject("ErrorObject.clsErrorObject") finds it by its ProgId.
 
 Namespace ErrorObject
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 ' Stand-in for the RAMV.GlobalSettings library, which can't be had here: its values come from
-' GlobalSettings.ini beside this assembly.
+' GlobalSettings.ini beside the program.
 
 Namespace RAMV.GlobalSettings
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 ' Stand-in for the NET_MultiString string table library, which can't be had here: the texts
-' come from MultiString.txt beside this assembly, one "index=text" a line.
+' come from MultiString.txt beside the program, one "index=text" a line.
 
 Namespace NET_MultiString
 

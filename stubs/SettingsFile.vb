@@ -3,13 +3,13 @@ Option Explicit On
 Imports System.IO
 
 ''' <summary>
-''' Reads the plain "key=value" files that the stand-ins keep beside their assembly.
+''' Reads the plain "key=value" files that the stand-ins keep beside the program's assemblies.
 ''' </summary>
 Friend Module SettingsFile
 
     Friend ReadOnly Property Folder As String
         Get
-            Return Path.GetDirectoryName(GetType(SettingsFile).Assembly.Location)
+            Return AppDomain.CurrentDomain.BaseDirectory
         End Get
     End Property
 

@@ -1,0 +1,72 @@
+Option Strict Off
+Option Explicit On
+Imports System.Windows.Forms
+Imports AccountNotes
+Imports Xunit
+
+''' <summary>
+''' The jobs as the host runs them: clsAccountNotes.Initialize opens the dialog on its own thread,
+''' and the tests work it there.
+''' </summary>
+Public Class DialogTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub OpenShowsTheType2NoteWithCaptionsFromTheStringTable()
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 1, 'Other', 'not this one'), ('P1', 2, 'Panel Note', 'Hello');")
+        Call New clsAccountNotes().Initialize("P1")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+
+        Assert.Equal({"Hello", "&OK", "&Cancel", "&Save", "Account Notes", "False"},
+                     dialog.Invoke(Function() New String() {dialog.txtAccountNotes.Text, dialog.cmdOK.Text, dialog.cmdCancel.Text, dialog.cmdSave.Text, dialog.Text, dialog.cmdSave.Enabled.ToString()}))
+        Click(dialog.cmdCancel)
+        WaitForClose()
+    End Sub
+
+    <Fact>
+    Public Sub SaveAddsTheNoteThenUpdatesIt()
+        MakeDatabase("INSERT INTO Panel VALUES ('P2', 77);")
+        Dim notes As New clsAccountNotes
+        notes.Initialize("P2")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+
+        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "First")
+        Assert.True(dialog.Invoke(Function() dialog.cmdSave.Enabled))
+        dialog.Invoke(Sub() dialog.cmdSave.PerformClick())
+        Assert.Equal({"P2|2|Panel Note|First"}, PanelNotes())
+        Assert.False(dialog.Invoke(Function() dialog.cmdSave.Enabled))
+        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "Second")
+        dialog.Invoke(Sub() dialog.cmdSave.PerformClick())
+        Assert.Equal({"P2|2|Panel Note|Second"}, PanelNotes())
+
+        Click(dialog.cmdOK)
+        WaitForClose()
+        notes.Initialize("P2")
+        dialog = WaitForDialog()
+        Assert.Equal("Second", dialog.Invoke(Function() dialog.txtAccountNotes.Text))
+        Click(dialog.cmdOK)
+        WaitForClose()
+    End Sub
+
+    <Theory>
+    <InlineData("Yes", "edited")>
+    <InlineData("No", "Hello")>
+    Public Sub ClosingWithEditsAsksAndYesSavesNoDiscards(ByVal Reply As String, ByVal Saved As String)
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
+        Call New clsAccountNotes().Initialize("P1")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "edited")
+
+        Click(dialog.cmdOK)
+        Dim box As Form = WaitForForm("MessageBoxForm")
+        Assert.Equal("Account Notes", box.Text)
+        Answer(box, Reply)
+        WaitForClose()
+        Assert.Equal({"P1|2|Panel Note|" & Saved}, PanelNotes())
+    End Sub
+
+End Class
