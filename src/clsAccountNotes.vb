@@ -41,8 +41,7 @@ Public Class clsAccountNotes
     Public Sub Terminate()
         If m_oForm Is Nothing = False Then
             If Not m_oForm.bIsDirty Then
-                m_oForm.Close()
-                m_oForm.Dispose()
+                CloseForm()
                 Exit Sub
             End If
 
@@ -51,15 +50,26 @@ Public Class clsAccountNotes
             Dim iRet As MsgBoxResult
             iRet = MsgBox(GetMultiString(1916) & vbNewLine & GetMultiString(554), CType(MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal, MsgBoxStyle), GetMultiString(555))
             If iRet = MsgBoxResult.Yes Then
-                m_oForm.Save()
+                m_oForm.Invoke(New Func(Of Integer)(AddressOf m_oForm.Save))
             Else
                 ' Clearing the flag on No stops FormClosed from asking the same question a second
                 ' time.
                 m_oForm.bIsDirty = False
             End If
-            m_oForm.Close()
-            m_oForm.Dispose()
+            CloseForm()
         End If
+    End Sub
+#End Region
+
+#Region "Private Methods"
+    ''' <summary>
+    ''' Under Mono, Close from another thread is only posted and a Dispose right after it hangs the
+    ''' dialog's thread, so the open dialog is closed on its own thread. Once the user has closed it,
+    ''' its handle is gone and only Dispose is left to do.
+    ''' </summary>
+    Private Sub CloseForm()
+        If m_oForm.IsHandleCreated Then m_oForm.Invoke(New MethodInvoker(AddressOf m_oForm.Close))
+        m_oForm.Dispose()
     End Sub
 #End Region
 

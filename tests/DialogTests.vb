@@ -69,4 +69,57 @@ Public Class DialogTests
         Assert.Equal({"P1|2|Panel Note|" & Saved}, PanelNotes())
     End Sub
 
+    <Fact>
+    Public Sub OneDialogAtATimeAndAgainOnceClosed()
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79), ('P2', 77); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
+        Dim notes As New clsAccountNotes
+        notes.Initialize("P1")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+
+        notes.Initialize("P2")
+        Threading.Thread.Sleep(1000)
+        Assert.Single(OpenForms())
+        Assert.Equal("Hello", dialog.Invoke(Function() dialog.txtAccountNotes.Text))
+        notes.Terminate()
+        WaitForClose()
+
+        notes.Initialize("P2")
+        dialog = WaitForDialog()
+        Assert.Equal("", dialog.Invoke(Function() dialog.txtAccountNotes.Text))
+        notes.Terminate()
+        WaitForClose()
+    End Sub
+
+    <Theory>
+    <InlineData("Yes", "edited")>
+    <InlineData("No", "Hello")>
+    Public Sub TerminateWithEditsAsksOnceAndYesSavesNoDiscards(ByVal Reply As String, ByVal Saved As String)
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
+        Dim notes As New clsAccountNotes
+        notes.Initialize("P1")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "edited")
+
+        Dim host As Task = Task.Run(AddressOf notes.Terminate)
+        Dim box As Form = WaitForForm("MessageBoxForm")
+        Assert.Equal("Account Notes", box.Text)
+        Answer(box, Reply)
+        Assert.True(host.Wait(10000))
+        ' A second question would hold FormClosed before it clears the open flag.
+        WaitForClose()
+        Assert.Equal({"P1|2|Panel Note|" & Saved}, PanelNotes())
+    End Sub
+
+    <Fact>
+    Public Sub TerminateAfterTheUserClosedTheDialogEndsQuietly()
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79);")
+        Dim notes As New clsAccountNotes
+        notes.Initialize("P1")
+        Click(WaitForDialog().cmdOK)
+        WaitForClose()
+
+        notes.Terminate()
+        Assert.Empty(OpenForms())
+    End Sub
+
 End Class

@@ -4,6 +4,9 @@ Imports System.Threading
 Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 
+' The tests share one database and the library's globals, so they run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: a new Local.mdb made from the schema in folder 3 of GlobalSettings.ini
 ''' (the test assemblies' folder), and the open dialogs and message boxes, worked on their own
