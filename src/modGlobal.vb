@@ -107,7 +107,7 @@ ErrorHandler:
 		End If
 		
 		If rs.EOF = True Then
-			PanelType = ""
+			PanelType = 0
 		Else
 			PanelType = rs.Fields("PanelType").Value
 		End If
