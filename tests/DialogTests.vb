@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Windows.Forms
 Imports AccountNotes
 Imports Xunit
 
@@ -14,6 +13,17 @@ Public Class DialogTests
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()
     End Sub
+
+    ''' <summary>
+    ''' Opens the dialog on P1's note "Hello" and changes the text to "edited".
+    ''' </summary>
+    Private Function OpenWithEdits(ByVal Notes As clsAccountNotes) As frmAccountNotes
+        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
+        Notes.Initialize("P1")
+        Dim dialog As frmAccountNotes = WaitForDialog()
+        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "edited")
+        Return dialog
+    End Function
 
     <Fact>
     Public Sub OpenShowsTheType2NoteWithCaptionsFromTheStringTable()
@@ -56,15 +66,8 @@ Public Class DialogTests
     <InlineData("Yes", "edited")>
     <InlineData("No", "Hello")>
     Public Sub ClosingWithEditsAsksAndYesSavesNoDiscards(ByVal Reply As String, ByVal Saved As String)
-        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
-        Call New clsAccountNotes().Initialize("P1")
-        Dim dialog As frmAccountNotes = WaitForDialog()
-        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "edited")
-
-        Click(dialog.cmdOK)
-        Dim box As Form = WaitForForm("MessageBoxForm")
-        Assert.Equal("Account Notes", box.Text)
-        Answer(box, Reply)
+        Click(OpenWithEdits(New clsAccountNotes).cmdOK)
+        Assert.Equal("Account Notes", Answer(Reply))
         WaitForClose()
         Assert.Equal({"P1|2|Panel Note|" & Saved}, PanelNotes())
     End Sub
@@ -94,16 +97,11 @@ Public Class DialogTests
     <InlineData("Yes", "edited")>
     <InlineData("No", "Hello")>
     Public Sub TerminateWithEditsAsksOnceAndYesSavesNoDiscards(ByVal Reply As String, ByVal Saved As String)
-        MakeDatabase("INSERT INTO Panel VALUES ('P1', 79); INSERT INTO PanelNotes VALUES ('P1', 2, 'Panel Note', 'Hello');")
         Dim notes As New clsAccountNotes
-        notes.Initialize("P1")
-        Dim dialog As frmAccountNotes = WaitForDialog()
-        dialog.Invoke(Sub() dialog.txtAccountNotes.Text = "edited")
+        OpenWithEdits(notes)
 
         Dim host As Task = Task.Run(AddressOf notes.Terminate)
-        Dim box As Form = WaitForForm("MessageBoxForm")
-        Assert.Equal("Account Notes", box.Text)
-        Answer(box, Reply)
+        Assert.Equal("Account Notes", Answer(Reply))
         Assert.True(host.Wait(10000))
         ' A second question would hold FormClosed before it clears the open flag.
         WaitForClose()

@@ -88,11 +88,14 @@ Friend Module TestSupport
     End Sub
 
     ''' <summary>
-    ''' Answers the open message box with the button captioned Answer ("Yes" or "No").
+    ''' Waits for a message box, answers it with the button captioned Reply ("Yes" or "No") and
+    ''' returns its title.
     ''' </summary>
-    Friend Sub Answer(ByVal Box As Form, ByVal Answer As String)
-        Click(Box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Answer))
-    End Sub
+    Friend Function Answer(ByVal Reply As String) As String
+        Dim box As Form = WaitForForm("MessageBoxForm")
+        Click(box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Reply))
+        Return box.Text
+    End Function
 
     ''' <summary>
     ''' Closes what a failed test left open until nothing is: a dialog with edits then asks, and
