@@ -12,6 +12,7 @@ Public Class clsAccountNotes
 #Region "Members"
     Private m_oForm As frmAccountNotes
     Public Shared bAccountNotesAlreadyOpen As Boolean = False
+    Private m_oShown As ManualResetEvent ' set once the dialog that Initialize opened is shown
 #End Region
 
 #Region "Public Methods"
@@ -21,6 +22,7 @@ Public Class clsAccountNotes
     ''' </summary>
     Public Sub Initialize(ByRef nValues As Object)
         If Not bAccountNotesAlreadyOpen Then
+            m_oShown = New ManualResetEvent(False)
             Dim t As New Thread(AddressOf ShowAccountNotes)
             t.Start(nValues)
             bAccountNotesAlreadyOpen = True
@@ -35,10 +37,13 @@ Public Class clsAccountNotes
         Main()
         m_sPanelGUID = CType(nValues, String)
         m_oForm = New frmAccountNotes
+        AddHandler m_oForm.Shown, Sub() m_oShown.Set()
         m_oForm.Display(m_sPanelGUID)
     End Sub
 
     Public Sub Terminate()
+        ' A Terminate right after Initialize waits for the dialog's thread to show it.
+        If m_oShown IsNot Nothing Then m_oShown.WaitOne()
         If m_oForm Is Nothing = False Then
             If Not m_oForm.bIsDirty Then
                 CloseForm()

@@ -109,9 +109,13 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub TerminateAfterTheUserClosedTheDialogEndsQuietly()
+    Public Sub TerminateRightAfterOpeningOrAfterTheUserClosedTheDialogEndsQuietly()
         MakeDatabase("INSERT INTO Panel VALUES ('P1', 79);")
         Dim notes As New clsAccountNotes
+        notes.Initialize("P1")
+        notes.Terminate()
+        WaitForClose()
+
         notes.Initialize("P1")
         Click(WaitForDialog().cmdOK)
         WaitForClose()
