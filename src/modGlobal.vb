@@ -99,6 +99,7 @@ ErrorHandler:
 			' Only the first matching row is read.
 			AccountNotes = rs.Fields("Memo").Value
 		End If
+		rs.Close()
 		
 		sSQL = "SELECT * FROM Panel WHERE GUID = '" & Replace(sPanelGUID, "'", "''") & "'"
 		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, 2, TBL_PANEL, 0)
@@ -113,6 +114,9 @@ ErrorHandler:
 		End If
 		
 SkipError: 
+		On Error Resume Next
+		rs.Close()
+		db.Close()
 		On Error GoTo 0
 		Exit Function
 ErrorHandler: 
@@ -168,6 +172,9 @@ ErrorHandler:
 		
 		SaveAccountNotes = 0
 SkipError: 
+		On Error Resume Next
+		rs.Close()
+		db.Close()
 		On Error GoTo 0
 		Exit Function
 ErrorHandler: 

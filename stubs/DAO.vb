@@ -39,6 +39,10 @@ Namespace DAO
             Return New Recordset(Connection, Name)
         End Function
 
+        Public Sub Close()
+            Connection.Close()
+        End Sub
+
     End Class
 
     Public Class Recordset
@@ -84,6 +88,14 @@ Namespace DAO
                 Return New Field(If(m_Buffer, m_Rows(0)), Name)
             End Get
         End Property
+
+        ''' <summary>
+        ''' Lets go of the rows read and of a row being added or edited.
+        ''' </summary>
+        Public Sub Close()
+            m_Rows.Clear()
+            m_Buffer = Nothing
+        End Sub
 
         Public Sub AddNew()
             m_Original = Nothing
