@@ -88,7 +88,7 @@ ErrorHandler:
 		
 		' Quotes are doubled so a GUID containing an apostrophe stays inside the SQL literal.
 		sSQL = "SELECT * FROM PanelNotes WHERE PanelGUID = '" & Replace(RTrim(sPanelGUID), "'", "''") & "' AND NoteTypeID = 2"
-		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, 2, TBL_PANELNOTES, 0)
+		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, ssdbOpenDynaset, TBL_PANELNOTES, ssdbReadWrite)
 		If Ret <> SUCCESS Then
 			Err.Raise(ERR_DBRSCREATE)
 		End If
@@ -102,7 +102,7 @@ ErrorHandler:
 		rs.Close()
 		
 		sSQL = "SELECT * FROM Panel WHERE GUID = '" & Replace(sPanelGUID, "'", "''") & "'"
-		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, 2, TBL_PANEL, 0)
+		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, ssdbOpenDynaset, TBL_PANEL, ssdbReadWrite)
 		If Ret <> SUCCESS Then
 			Err.Raise(ERR_DBRSCREATE)
 		End If
@@ -149,7 +149,7 @@ ErrorHandler:
 		End If
 		
 		sSQL = "SELECT * FROM PanelNotes WHERE PanelGUID = '" & Replace(RTrim(sPanelGUID), "'", "''") & "' AND NoteTypeID = 2"
-		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, 2, TBL_PANELNOTES, 0)
+		Ret = gDbObj.CreateDynaWise(db, rs, sSQL, ssdbOpenDynaset, TBL_PANELNOTES, ssdbReadWrite)
 		If Ret <> SUCCESS Then
 			Err.Raise(ERR_DBRSCREATE)
 		End If
@@ -170,7 +170,7 @@ ErrorHandler:
 		rs.Fields("Memo").Value = AccountNotes
 		rs.Update()
 		
-		SaveAccountNotes = 0
+		SaveAccountNotes = SUCCESS
 SkipError: 
 		On Error Resume Next
 		rs.Close()
