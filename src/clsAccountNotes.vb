@@ -35,7 +35,7 @@ Public Class clsAccountNotes
     ''' </summary>
     Public Sub ShowAccountNotes(ByVal nValues As Object)
         Main()
-        m_sPanelGUID = CType(nValues, String)
+        m_sPanelGUID = nValues
         m_oForm = New frmAccountNotes
         AddHandler m_oForm.Shown, Sub() m_oShown.Set()
         m_oForm.Display(m_sPanelGUID)
@@ -53,7 +53,7 @@ Public Class clsAccountNotes
 
             'prompt user
             Dim iRet As MsgBoxResult
-            iRet = MsgBox(GetMultiString(1916) & vbNewLine & GetMultiString(554), CType(MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal, MsgBoxStyle), GetMultiString(555))
+            iRet = MsgBox(GetMultiString(1916) & vbNewLine & GetMultiString(554), MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal, GetMultiString(555))
             If iRet = MsgBoxResult.Yes Then
                 m_oForm.Invoke(New Func(Of Integer)(AddressOf m_oForm.Save))
             Else

@@ -78,13 +78,12 @@ Friend Class frmAccountNotes
 	
 	Public Sub Display(ByVal sPanelGUID As String)
 		
-		Dim nRet As Object
         Dim sNotes As String
         Dim lID As Integer
 
 		m_sPanelGUID = sPanelGUID
 		
-		nRet = GetAccountNotes(sPanelGUID, sNotes, lID)
+		GetAccountNotes(sPanelGUID, sNotes, lID)
 		Me.txtAccountNotes.Text = sNotes
 		' Setting the text above raises TextChanged, which marks the form dirty. It is reset here
 		' so a freshly loaded note does not count as an unsaved change.
