@@ -97,15 +97,15 @@ Friend Class frmAccountNotes
 		' topic 481.html. Any other value leaves the provider without a namespace, so the form has
 		' no context help.
 		If lID = 79 Or lID = 80 Or lID = 81 Or lID = 74 Or lID = 75 Or lID = 76 Or lID = 82 Then
-            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\\US1B_1033.chm"
+            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\US1B_1033.chm"
 			hlp.SetHelpNavigator(Me, HelpNavigator.Topic)
 			hlp.SetHelpKeyword(Me, "481.html")
 		ElseIf lID = 77 Or lID = 78 Then 
-            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\\US1A_1033.chm"
+            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\US1A_1033.chm"
 			hlp.SetHelpNavigator(Me, HelpNavigator.Topic)
 			hlp.SetHelpKeyword(Me, "481.html")
         ElseIf lID = 83 Then
-            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\\B465_V2_1033.chm"
+            hlp.HelpNamespace = CGlobalSettings.GetFolderValue(7) & "\B465_V2_1033.chm"
             hlp.SetHelpNavigator(Me, HelpNavigator.Topic)
             hlp.SetHelpKeyword(Me, "481.html")
         End If
