@@ -4,7 +4,7 @@ Imports AccountNotes
 Imports Xunit
 
 ''' <summary>
-''' The jobs as the host runs them: clsAccountNotes.Initialize opens the dialog on its own thread,
+''' The dialog as the host runs it: clsAccountNotes.Initialize opens the dialog on its own thread,
 ''' and the tests work it there.
 ''' </summary>
 Public Class DialogTests

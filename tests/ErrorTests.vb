@@ -4,7 +4,7 @@ Imports AccountNotes
 Imports Xunit
 
 ''' <summary>
-''' Job 7: a failing database step reaches the error object, and the routine returns its number.
+''' A failing database step reaches the error object, and the routine returns its number.
 ''' </summary>
 Public Class ErrorTests
 
